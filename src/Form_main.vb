@@ -52,9 +52,9 @@ Public Class Form_main
                 hitnum = 0
             End If
         Next
-        ' indexnum equals the number of windows tried only when every one of them missed, and then
-        ' -1 is returned.
-        If indexnum = fs.Length - mybyte_length - fs.Position + 1 Then
+        ' Every window tried missed, or none fit before the end: indexnum is then at least the
+        ' number of windows, and -1 is returned.
+        If indexnum >= fs.Length - mybyte_length - fs.Position + 1 Then
             FindText = -1
         Else
 
@@ -93,8 +93,8 @@ Public Class Form_main
             End If
         Next
         ' The windows tried run from Position - 1 down to mybyte_length - 1, which makes Position
-        ' - mybyte_length + 1 of them.
-        If indexnum = fs.Position - mybyte_length + 1 Then
+        ' - mybyte_length + 1 of them, or none when that is not above 0.
+        If indexnum >= fs.Position - mybyte_length + 1 Then
             rFindText = -1
         Else
 
@@ -138,7 +138,7 @@ Public Class Form_main
                     hitnum = 0
                 End If
             Next
-            If indexnum = fs.Length - mybyte_length - fs.Position + 1 Then
+            If indexnum >= fs.Length - mybyte_length - fs.Position + 1 Then
                 FindHex = -1
             Else
 
@@ -182,7 +182,7 @@ Public Class Form_main
                     hitnum = 0
                 End If
             Next
-            If indexnum = fs.Position - mybyte_length + 1 Then
+            If indexnum >= fs.Position - mybyte_length + 1 Then
                 rFindHex = -1
             Else
 
@@ -282,11 +282,12 @@ Public Class Form_main
                         yhj = "本机"
                         '读入内容
                         si = FindHex(yuanwengj, myard, "00")
+                        If si = -1 Then si = yuanwengj.Length - 1
                         yuanwengj.Position = si + 1
-                        For neirongweizi = cesr To si
+                        For neirongweizi = cesr To si - 1
                             ' FF followed by 02 anywhere between the time bytes and the closing 00
-                            ' marks the record as sent by this phone. Otherwise the entered number
-                            ' is the sender.
+                            ' (or the end of the file) marks the record as sent by this phone.
+                            ' Otherwise the entered number is the sender.
                             If ((myard(neirongweizi) = 255) And (myard(neirongweizi + 1) = 2)) Then
                                 sjf = "本机"
                                 yhj = yhmr
@@ -402,6 +403,7 @@ Public Class Form_main
                         yhj = "本机"
                         '读入内容
                         si = FindHex(yuanwengj, myard, "00")
+                        If si = -1 Then si = yuanwengj.Length - 1
                         yuanwengj.Position = si + 1
                         For neirongweizi = cesr To si
                             If myard(neirongweizi) = 2 Then
@@ -498,6 +500,7 @@ Public Class Form_main
                     '查找头和尾
                     head = rFindHex(yuanwengj, myard, "00000000")
                     tail = FindHex(yuanwengj, myard, "00000000")
+                    If tail = -1 Then tail = yuanwengj.Length
                     yuanwengj.Position = head
                     '定义一个循环
                     Do While yuanwengj.Position < tail
@@ -506,7 +509,8 @@ Public Class Form_main
                         Else : Exit Do
                         End If
                         ' Only a 31 byte followed by 51, 53 or 56 starts a number. Any other 31
-                        ' skips 30 bytes and then jumps to the next 00.
+                        ' skips 30 bytes and then jumps to the next 00, or ends the block when
+                        ' there is none.
                         If myard(yuanwengj.Position + 1) = 51 Or myard(yuanwengj.Position + 1) = 53 Or myard(yuanwengj.Position + 1) = 56 Then
                             ' ReadChars decodes UTF-8 through yld and moves the stream past the 11
                             ' characters, so the search for 01 starts after the number.
@@ -537,8 +541,9 @@ Public Class Form_main
                             yhj = "本机"
                             '读入内容
                             si = FindHex(yuanwengj, myard, "00")
+                            If si = -1 Then si = yuanwengj.Length - 1
                             yuanwengj.Position = si + 1
-                            For neirongweizi = neirongqishi To si
+                            For neirongweizi = neirongqishi To si - 1
                                 If ((myard(neirongweizi) = 255) And (myard(neirongweizi + 1) = 2)) Then
                                     sjf = "本机"
                                     yhj = "对方"
@@ -552,7 +557,7 @@ Public Class Form_main
                             bcwb.Flush()
                             bcwber.Flush()
                             count += 1
-                        Else : yuanwengj.Position += 30 : yuanwengj.Position = FindHex(yuanwengj, myard, "00")
+                        Else : yuanwengj.Position += 30 : si = FindHex(yuanwengj, myard, "00") : If si = -1 Then Exit Do Else yuanwengj.Position = si
                         End If
                     Loop
                 End If
