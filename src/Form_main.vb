@@ -608,7 +608,7 @@ Public Class Form_main
         Dim head As Long
         Dim tail As Long
         yuanwengj.Position = 0
-        lyr = 1
+        lyr = 0
         Do While yuanwengj.Position < yuanwengj.Length         'Do开始
             If FindHex(yuanwengj, myard, "EFBC8C") > -1 Then
                 yuanwengj.Position = FindHex(yuanwengj, myard, "EFBC8C")
@@ -619,6 +619,8 @@ Public Class Form_main
             If FindHex(yuanwengj, myard, "00") > -1 Then
                 tail = FindHex(yuanwengj, myard, "00")
             Else
+                ' A last hit with no 00 after it is counted too.
+                lyr += 1
                 Exit Do
             End If
             ' Moving one past the next 00 makes the next search start after this record's end.
@@ -664,7 +666,7 @@ Public Class Form_main
             Dim yld As New BinaryReader(yuanwengj, Encoding.UTF8)
             Dim bcwb As New StreamWriter(bcwber)
             Dim lyr As Integer
-            lyr = 1
+            lyr = 0
             Dim myard As Byte() = yld.ReadBytes(yuanwengj.Length)
             '定义一个搜索出字节
             Dim myjh As Byte() = Encoding.UTF8.GetBytes(yhmr)
@@ -681,6 +683,7 @@ Public Class Form_main
                 If FindHex(yuanwengj, myard, "00") > -1 Then
                     si = FindHex(yuanwengj, myard, "00")
                 Else
+                    lyr += 1
                     Exit Do
                 End If
                 yuanwengj.Position = si + 1

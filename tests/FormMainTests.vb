@@ -208,10 +208,10 @@ Public Class FormMainTests
     <Fact>
     Public Sub DeepNumber_CountsTheSuspectedMessages()
         Choose("RadioButton_wscdb", "RadioButton_dx", FourRecords)
-        Assert.Equal("提取结束，共检测到本手机与5678来往的4条疑似短信", Click("Button_sdhm", "5678").Messages.Last())
+        Assert.Equal("提取结束，共检测到本手机与5678来往的3条疑似短信", Click("Button_sdhm", "5678").Messages.Last())
         Dim text = Report("5678_db_深度指定.txt")
         Assert.Contains("检测本机与5678的所有短信来往记录", text)
-        Assert.Contains("共检测到大约 4 条疑似短信", text)
+        Assert.Contains("共检测到大约 3 条疑似短信", text)
     End Sub
 
     <Fact>
@@ -229,8 +229,8 @@ Public Class FormMainTests
     <Fact>
     Public Sub DeepRecoverAll_CountsTheSuspectedMessages()
         Choose("RadioButton_wscjour", "RadioButton_yd", FourRecords)
-        Assert.Equal("提取结束，共深度提取本手机5条疑似短信", Click("Button_blall").Messages.Last())
-        Assert.Contains("共检测到大约 5 条疑似短信", Report("jo_深度所有.txt"))
+        Assert.Equal("提取结束，共深度提取本手机4条疑似短信", Click("Button_blall").Messages.Last())
+        Assert.Contains("共检测到大约 4 条疑似短信", Report("jo_深度所有.txt"))
     End Sub
 
     <Fact>
