@@ -714,7 +714,7 @@ Public Class Form_main
             MsgBox("您还没有恢复")
         Else
             ' The path is quoted so a folder name with spaces stays one argument.
-            Shell("explorer.exe """ & bcml & """", 1)
+            Shell("explorer.exe """ & bcml & """", AppWinStyle.NormalFocus)
         End If
     End Sub
 
@@ -904,7 +904,7 @@ Public Class Form_main
         End If
     End Sub
     Private Sub Button_shuoming_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_shuoming.Click
-        Shell("explorer.exe " + "http://www.help-site.example/news/html/?423.html", 2)
+        Shell("explorer.exe " + "http://www.help-site.example/news/html/?423.html", AppWinStyle.MinimizedFocus)
     End Sub
 
     Private Sub Form_main_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
