@@ -726,11 +726,11 @@ Public Class Form_main
         TextBox_ts.Text = ""
     End Sub
 
-    Private Sub Button_sdhf_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button_blall.MouseMove
+    Private Sub Button_blall_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Button_blall.MouseMove
         TextBox_ts.Text = "  深度提取本手机所有SIM卡的疑似短信" + vbCrLf + "  最为彻底的恢复方式,但恢复结果只有短信片断,没有短信时间 手机号码信息,不必指定本机手机卡类别"
     End Sub
 
-    Private Sub Button_sdhf_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_blall.MouseLeave
+    Private Sub Button_blall_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button_blall.MouseLeave
         TextBox_ts.Text = ""
     End Sub
  
