@@ -31,10 +31,8 @@ Public Class Form_main
         ' This is the last start offset where the whole pattern still fits. Example: a 100-byte
         ' file and an 11-byte pattern give 89, covering bytes 89 to 99.
         Dim lasti As Integer = fs.Length - mybyte_length
-        Dim templai As Long
         Dim templaj As Long
         For i As Integer = starti To lasti
-            templai = i
             templaj = i
             ' Every byte of the window is compared with no early exit on a mismatch, so one call
             ' costs about file length times pattern length.
@@ -45,7 +43,7 @@ Public Class Form_main
                 templaj += 1
             Next
             If hitnum = mybyte_length Then
-                FindText = templai
+                FindText = i
                 Exit Function
             Else
                 indexnum += 1
@@ -71,10 +69,8 @@ Public Class Form_main
         ' The window's last byte never drops below mybyte_length - 1, so its first byte stays at
         ' offset 0 or later.
         Dim lasti As Integer = mybyte_length - 1
-        Dim templai As Long
         Dim templaj As Long
         For i As Integer = starti To lasti Step -1
-            templai = i
             templaj = i
             For j As Integer = mybyte_length - 1 To 0 Step -1
                 If filebyte(templaj) = mybyte(j) Then
@@ -85,7 +81,7 @@ Public Class Form_main
             If hitnum = mybyte_length Then
                 ' i is the window's last byte, and the start offset is returned. Example: a 4-byte
                 ' match ending at 103 returns 100.
-                rFindText = templai - mybyte_length + 1
+                rFindText = i - mybyte_length + 1
                 Exit Function
             Else
                 indexnum += 1
@@ -119,10 +115,8 @@ Public Class Form_main
             Dim indexnum As Long = 0
             Dim hitnum As Integer = 0
             Dim lasti As Integer = fs.Length - mybyte_length
-            Dim templai As Long
             Dim templaj As Long
             For i As Integer = starti To lasti
-                templai = i
                 templaj = i
                 For j As Integer = 0 To mybyte_length - 1
                     If filebyte(templaj) = mybyte(j) Then
@@ -131,7 +125,7 @@ Public Class Form_main
                     templaj += 1
                 Next
                 If hitnum = mybyte_length Then
-                    FindHex = templai
+                    FindHex = i
                     Exit Function
                 Else
                     indexnum += 1
@@ -163,10 +157,8 @@ Public Class Form_main
             Dim indexnum As Long = 0
             Dim hitnum As Integer = 0
             Dim lasti As Integer = mybyte_length - 1
-            Dim templai As Long
             Dim templaj As Long
             For i As Integer = starti To lasti Step -1
-                templai = i
                 templaj = i
                 For j As Integer = mybyte_length - 1 To 0 Step -1
                     If filebyte(templaj) = mybyte(j) Then
@@ -175,7 +167,7 @@ Public Class Form_main
                     templaj -= 1
                 Next
                 If hitnum = mybyte_length Then
-                    rFindHex = templai - mybyte_length + 1
+                    rFindHex = i - mybyte_length + 1
                     Exit Function
                 Else
                     indexnum += 1
