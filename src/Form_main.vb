@@ -193,7 +193,6 @@ Public Class Form_main
         Dim star As Byte()   'short型 短字节型 数据数组
         Dim cefs As Boolean    '短信测验标示
         Dim count As Integer  '满足要求的记录计数
-        Dim neirongkaishiweizhi As Long  '短信内容的起始位置
         Dim sjf As String   '发送方
         Dim yhj As String  '用户手机号
         Dim cesr As Long  '短信测验值起始位置测验和写入
@@ -266,7 +265,6 @@ Public Class Form_main
                         ' cesr keeps the offset right after the time bytes, and the direction scan
                         ' below starts there, before the 8-byte skip.
                         yuanwengj.Position += 8
-                        neirongkaishiweizhi = yuanwengj.Position
                         '写入记录号
                         bcwb.WriteLine("短信时间：" + shijian)
                         bcwb.Write("短信内容：")
@@ -461,15 +459,12 @@ Public Class Form_main
         Dim linshir As New BinaryReader(linshib)
         Dim linshiw As New BinaryWriter(linshib)
         Dim bcwb As New StreamWriter(bcwber)
-        Dim yuanzifuc As New StreamReader(yuanwengj)
         Dim myard As Byte() = yld.ReadBytes(yuanwengj.Length)
         yuanwengj.Position = 0
         Dim duan As Boolean
         Dim head As Long
         Dim tail As Long
         Dim neirongqishi As Long
-        Dim neirongjieshu As Long
-        Dim fsz(-1) As Char
         Dim yckss As Long
         Dim yjs As Long
 
@@ -527,7 +522,6 @@ Public Class Form_main
                             ' neirongqishi keeps the offset after the time bytes for the direction
                             ' scan. The skip here is 7 bytes, not 8.
                             yuanwengj.Position += 7
-                            neirongjieshu = yuanwengj.Position
                             bcwb.Write("短信内容：")
                             sjf = "对方"
                             yhj = "本机"
@@ -597,7 +591,6 @@ Public Class Form_main
         Dim bcwb As New StreamWriter(bcwber)
         Dim lyr As Integer
         Dim myard As Byte() = yld.ReadBytes(yuanwengj.Length)
-        Dim head As Long
         Dim tail As Long
         yuanwengj.Position = 0
         lyr = 0
@@ -607,7 +600,6 @@ Public Class Form_main
             Else
                 Exit Do
             End If
-            head = rFindHex(yuanwengj, myard, "00")
             If FindHex(yuanwengj, myard, "00") > -1 Then
                 tail = FindHex(yuanwengj, myard, "00")
             Else
